@@ -1,0 +1,7 @@
+-- The THEMEPROCBS database (SQLite): sqlite3 cbs.db < Schema.sql
+CREATE TABLE CSH_mBranch (BrID TEXT PRIMARY KEY, BrName TEXT NOT NULL);
+CREATE TABLE CSH_mCashier (BrID TEXT NOT NULL REFERENCES CSH_mBranch, CashierID TEXT NOT NULL, CashierName TEXT NOT NULL, PRIMARY KEY (BrID, CashierID));
+CREATE TABLE CSH_mAccount (AcctID TEXT NOT NULL, BrID TEXT NOT NULL REFERENCES CSH_mBranch, AcctName TEXT NOT NULL, PrdID TEXT NOT NULL, PRIMARY KEY (AcctID, BrID));
+CREATE TABLE CSH_tCashierEntity (BrID TEXT NOT NULL, CashierID TEXT NOT NULL, AcctID TEXT, PrdID TEXT, PRIMARY KEY (BrID, CashierID));
+-- BusnsDt is yyyy-MM-dd text; Status is O (open) or C (closed).
+CREATE TABLE CSH_tVault (BrID TEXT NOT NULL REFERENCES CSH_mBranch, BusnsDt TEXT NOT NULL, Status TEXT NOT NULL CHECK (Status IN ('O', 'C')), PRIMARY KEY (BrID, BusnsDt));
