@@ -26,6 +26,17 @@ Public Class VaultTests
         Assert.NotEmpty(objMsg.Value)
     End Sub
 
+    <Fact>
+    Public Sub FnchkStat_SecondCallKeepsNoEarlierMessage()
+        Dim objBL As New CSH_BL.BL_VaultOpening
+        Dim strReq = "<Request><CSH_tVault><BrID>{0}</BrID><BusnsDt>2026-12-15</BusnsDt></CSH_tVault></Request>"
+        Dim arrFirst() As String = objBL.FnchkStat("U1", String.Format(strReq, "001"))
+        Dim arrSecond() As String = objBL.FnchkStat("U1", String.Format(strReq, "002"))
+        Assert.Equal("-1", arrSecond(0))
+        Assert.Null(arrSecond(1))
+        Assert.Equal("0", arrFirst(0))
+    End Sub
+
     <Theory, InlineData("001", "2026-12-15", "O"), InlineData("001", "2026-12-14", "C"), InlineData("002", "2026-12-15", "")>
     Public Sub FuncSelectDetails_ReturnsVaultStatus(ByVal strBrID As String, ByVal strBusnsDt As String, ByVal strStatus As String)
         Dim objBL As New CASHIERS.BL.BL_VaultClose

@@ -40,6 +40,7 @@ Public Class BL_VaultOpening
     Public Function FnchkStat(ByVal strunqid As String, ByVal strXML As String) As String()
 
         Try
+            ReDim StrRet(2)
             dsOM = New DataSet()
             objXMLMsg.FuncGetXMLString(strXML, ColnEntVar, dsOM, StrErrMsg, ScrXmlSchema)
             strMnuID = objBSyGen.FnRtnEntColValue(ColnEntVar, "evMnuId")
@@ -63,8 +64,7 @@ Public Class BL_VaultOpening
                 End If
                 StrRet(1) = StrErrMsg
             Else
-                ' Only slot 0 is set here, so slot 1 keeps whatever an earlier call on this
-                ' instance left there.
+                ' Only slot 0 is set here; slot 1 stays empty.
                 StrRet(0) = "-1"
             End If
 
