@@ -5,8 +5,8 @@ Public Class VaultTests
         FnUseDb()
     End Sub
 
-    Private Function FnchkStat(ByVal strBrID As String, ByVal strBusnsDt As String) As String()
-        Return New CSH_BL.BL_VaultOpening().FnchkStat("U1", <Request><evMnuId>CSH02</evMnuId><evUsrId>U1</evUsrId>
+    Private Function FnchkStat(ByVal strBrID As String, ByVal strBusnsDt As String, Optional ByVal objBL As CSH_BL.BL_VaultOpening = Nothing) As String()
+        Return If(objBL, New CSH_BL.BL_VaultOpening).FnchkStat("U1", <Request><evMnuId>CSH02</evMnuId><evUsrId>U1</evUsrId>
                                                                   <CSH_tVault><BrID><%= strBrID %></BrID><BusnsDt><%= strBusnsDt %></BusnsDt></CSH_tVault>
                                                               </Request>.ToString())
     End Function
@@ -29,9 +29,8 @@ Public Class VaultTests
     <Fact>
     Public Sub FnchkStat_SecondCallKeepsNoEarlierMessage()
         Dim objBL As New CSH_BL.BL_VaultOpening
-        Dim strReq = "<Request><CSH_tVault><BrID>{0}</BrID><BusnsDt>2026-12-15</BusnsDt></CSH_tVault></Request>"
-        Dim arrFirst() As String = objBL.FnchkStat("U1", String.Format(strReq, "001"))
-        Dim arrSecond() As String = objBL.FnchkStat("U1", String.Format(strReq, "002"))
+        Dim arrFirst() As String = FnchkStat("001", "2026-12-15", objBL)
+        Dim arrSecond() As String = FnchkStat("002", "2026-12-15", objBL)
         Assert.Equal("-1", arrSecond(0))
         Assert.Null(arrSecond(1))
         Assert.Equal("0", arrFirst(0))
