@@ -109,17 +109,17 @@ Public Class BL_CashierEntity_can
                         End If
                     End If
                     If mode = "N" Then
-                        Dim stretails As String, strCD As String, Field As String, strrem As String
-                        stretails = "CSH_tCashierEntity " : Field = "CashierID"
+                        Dim strTable As String, strCD As String, Field As String, strCaption As String
+                        strTable = "CSH_tCashierEntity " : Field = "CashierID"
                         strLBrId = myds.Tables(0).Rows(0).Item("BrID")
                         CashierID = myds.Tables(0).Rows(0).Item("CashierID")
                         strCD = objdal.FnchkCombinationExistancy(struniqueid, CashierID, strLBrId)
                         ' An empty combination result raises V023, with the CashierID caption
                         ' filled into the text.
                         If strCD = "" Then
-                            strrem = THEMEPROCBSFRW.FRW.TTXMLMessage.clsXMLMessage.FnReadCaption(ScrXmlCaption, stretails, Field)
+                            strCaption = THEMEPROCBSFRW.FRW.TTXMLMessage.clsXMLMessage.FnReadCaption(ScrXmlCaption, strTable, Field)
                             strerrmsg1 = objttdev.FNReadResource("V023", strLang, "MSG")
-                            Dim str10 As String = THEMEPROCBSFRW.FRW.TTXMLMessage.clsXMLMessage.FnAssgnMsgParam(strrem, strerrmsg1)
+                            Dim str10 As String = THEMEPROCBSFRW.FRW.TTXMLMessage.clsXMLMessage.FnAssgnMsgParam(strCaption, strerrmsg1)
                             strerrmsg = objxml.FuncAppendMessage(strerrmsg, "V023", "VALIDATION", str10, "")
                             Dsstr(1) = strerrmsg
                             Dsstr(0) = "0"
