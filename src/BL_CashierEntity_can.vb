@@ -119,8 +119,7 @@ Public Class BL_CashierEntity_can
                         If strCD = "" Then
                             strCaption = THEMEPROCBSFRW.FRW.TTXMLMessage.clsXMLMessage.FnReadCaption(ScrXmlCaption, strTable, Field)
                             strerrmsg1 = objttdev.FNReadResource("V023", strLang, "MSG")
-                            Dim str10 As String = THEMEPROCBSFRW.FRW.TTXMLMessage.clsXMLMessage.FnAssgnMsgParam(strCaption, strerrmsg1)
-                            strerrmsg = objxml.FuncAppendMessage(strerrmsg, "V023", "VALIDATION", str10, "")
+                            strerrmsg = objxml.FuncAppendMessage(strerrmsg, "V023", "VALIDATION", THEMEPROCBSFRW.FRW.TTXMLMessage.clsXMLMessage.FnAssgnMsgParam(strCaption, strerrmsg1), "")
                             Dsstr(1) = strerrmsg
                             Dsstr(0) = "0"
                         End If
